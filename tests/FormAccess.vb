@@ -1,5 +1,6 @@
 ' Reaches Form1's private state and raises its events, as the running program would, on a Form1
-' that is created and never shown: its Load, the licence check, never runs.
+' that is created and never shown: its Load, the licence check, never runs. Xdotool drives the
+' X display.
 Module FormAccess
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
@@ -15,4 +16,13 @@ Module FormAccess
     Sub Raise(target As Object, onEvent As String, e As EventArgs)
         target.GetType().GetMethod(onEvent, Flags).Invoke(target, {e})
     End Sub
+
+    ' Runs xdotool on the test's X display and returns what it printed.
+    Function Xdotool(arguments As String) As String
+        Using tool = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim output = tool.StandardOutput.ReadToEnd()
+            tool.WaitForExit()
+            Return output
+        End Using
+    End Function
 End Module
