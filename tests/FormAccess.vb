@@ -8,14 +8,55 @@ Module FormAccess
         Return GetType(Form1).GetField(name, Flags).GetValue(f)
     End Function
 
-    Sub SetField(f As Form1, name As String, value As Object)
-        GetType(Form1).GetField(name, Flags).SetValue(f, value)
+    ' Sets fields from name, value pairs.
+    Sub SetFields(f As Form1, ParamArray namesAndValues() As Object)
+        For i = 0 To namesAndValues.Length - 1 Step 2
+            GetType(Form1).GetField(CStr(namesAndValues(i)), Flags).SetValue(f, namesAndValues(i + 1))
+        Next
     End Sub
 
     ' Calls a protected On... method (OnKeyDown, OnPaint, OnTick, ...), which raises the event.
     Sub Raise(target As Object, onEvent As String, e As EventArgs)
         target.GetType().GetMethod(onEvent, Flags).Invoke(target, {e})
     End Sub
+
+    Sub Press(f As Form1, key As Keys)
+        Raise(f, "OnKeyDown", New KeyEventArgs(key))
+    End Sub
+
+    Function Timer1(f As Form1) As Timer
+        Return CType(GetField(f, "_Timer1"), Timer)
+    End Function
+
+    Sub Tick(f As Form1)
+        Raise(Timer1(f), "OnTick", EventArgs.Empty)
+    End Sub
+
+    Function Shuttle(f As Form1) As Label
+        Return CType(f.Controls("Label5"), Label)
+    End Function
+
+    ' Runs show, answers the message box it opens from a timer started before it, and returns the
+    ' box's title and text.
+    Function Answer(answerWith As DialogResult, show As Action) As String
+        Dim seen As String = Nothing
+        Using watch As New Timer With {.Interval = 100}
+            AddHandler watch.Tick,
+                Sub()
+                    For Each box As Form In Application.OpenForms
+                        If box.GetType().Name = "MessageBoxForm" Then
+                            seen = box.Text & vbLf & CStr(box.GetType().GetField("msgbox_text", Flags).GetValue(box))
+                            watch.Stop()
+                            box.DialogResult = answerWith
+                            Exit For
+                        End If
+                    Next
+                End Sub
+            watch.Start()
+            show()
+        End Using
+        Return seen
+    End Function
 
     ' Runs xdotool on the test's X display and returns what it printed.
     Function Xdotool(arguments As String) As String

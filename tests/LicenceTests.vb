@@ -10,7 +10,7 @@ Public Class LicenceTests
             Dim deadline = Now.AddSeconds(30)
             Do Until FormAccess.Xdotool("search --name . getwindowname %@").Split(CChar(vbLf)).Contains(title)
                 Assert.True(Now < deadline, "no dialog titled " & title)
-                Thread.Sleep(200)
+                Threading.Thread.Sleep(200)
             Loop
             ' OK answers the dialog once it has the focus; the program then ends.
             Do Until program.WaitForExit(500)
