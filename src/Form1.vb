@@ -65,6 +65,7 @@ Private Sub Form1_Paint(ByVal sender As System.Object, ByVal e As System.Windows
     Dim b As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Horizontal, Color.Yellow, Color.MediumSpringGreen)
     ' This draws the floor band at y 500 to 550.
     e.Graphics.FillRectangle(b, 50, 500, 700, 50)
+    b.Dispose()
     ' This draws the net, 3 pixels wide at x 399, from y 425 down to the floor.
     e.Graphics.FillRectangle(Brushes.Blue, 399, 425, 3, 75)
 End Sub
