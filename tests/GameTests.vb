@@ -1,4 +1,5 @@
-' Jobs 3 to 9, on a Form1 that is created and never shown: behind the licence check.
+' Serve positioning, serve, flight, return, point, game set and quit, on a Form1 that is created
+' and never shown: behind the licence check.
 Public Class GameTests
     <Theory>
     <InlineData(True, Keys.NumPad8, Keys.NumPad6, Keys.NumPad2, Keys.NumPad4, 50, 300)>
